@@ -75,4 +75,18 @@ internal sealed partial class MatlabRuntime : IDisposable
     System.GC.SuppressFinalize(this);
   }
 
+  private void Dispose(bool disposing)
+  {
+    disposed = true;
+  }
+
+  public MWArray mfsolve(MWArray mode, MWArray solverType, MWArray modelInput, MWArray nbcInput, MWArray modelOutput, MWArray nbcOutput)
+  {
+    return mcr.EvaluateFunction("mfsolve", mode, solverType, modelInput, nbcInput, modelOutput, nbcOutput);
+  }
+
+  public MWArray[] mfsolve(int numArgsOut, MWArray mode, MWArray solverType, MWArray modelInput, MWArray nbcInput)
+  {
+    return mcr.EvaluateFunction(numArgsOut, "mfsolve", mode, solverType, modelInput, nbcInput);
+  }
 }
