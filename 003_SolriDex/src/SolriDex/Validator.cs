@@ -48,7 +48,7 @@ namespace SolriDex
       return blnPresent;
     }
 
-    bool ISACTIVATED(string sourcePath)
+    internal bool ISACTIVATED(string sourcePath)
     {
       DateTime registrationDate = new DateTime();
 
@@ -104,7 +104,7 @@ namespace SolriDex
       return _activationFile;
     }
 
-    string Base64Decode(string base64EncodedData)
+    internal string Base64Decode(string base64EncodedData)
     {
       if (string.IsNullOrEmpty(base64EncodedData)) return string.Empty;
       try
@@ -149,7 +149,7 @@ namespace SolriDex
     }
 
     //Decrypt a string using a password
-    string DEC(string cipherString, string pass)
+    internal string DEC(string cipherString, string pass)
     {
       try
       {
