@@ -44,24 +44,29 @@ namespace SolriDex
       var rights = FileSystemRights.Modify;
       var sid = new SecurityIdentifier(WellKnownSidType.BuiltinUsersSid, null);
       var inheritanceFlags = InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit;
+      // access rules are Windows' own: elsewhere (Mono) the folders are only created
+      var windows = Environment.OSVersion.Platform == PlatformID.Win32NT;
 
       if (!Directory.Exists(CompanyFolderPath))
       {
         di = Directory.CreateDirectory(CompanyFolderPath);
-        var security = di.GetAccessControl();
+        if (windows)
+        {
+          var security = di.GetAccessControl();
 
-        var rule = new FileSystemAccessRule(sid, rights, AccessControlType.Allow);
-        bool modified;
-        security.ModifyAccessRule(AccessControlModification.Add, rule, out modified);
+          var rule = new FileSystemAccessRule(sid, rights, AccessControlType.Allow);
+          bool modified;
+          security.ModifyAccessRule(AccessControlModification.Add, rule, out modified);
 
-        di.SetAccessControl(security);
+          di.SetAccessControl(security);
+        }
       }
 
       if (!Directory.Exists(ApplicationFolderPath))
       {
         di = Directory.CreateDirectory(ApplicationFolderPath);
 
-        if (allUsers)
+        if (allUsers && windows)
         {
           var security = di.GetAccessControl();
           var rule = new FileSystemAccessRule(sid, rights, inheritanceFlags, PropagationFlags.InheritOnly, AccessControlType.Allow);
