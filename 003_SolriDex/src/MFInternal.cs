@@ -50,7 +50,6 @@ internal static class DebugLog
 internal static class RuntimeGate
 {
   public static bool Licensed;
-  private static bool initialized;
 
   // looks for MFLicense.dat beside this dll
   public static bool InitializeLicense()
@@ -62,7 +61,6 @@ internal static class RuntimeGate
   public static bool InitializeLicense(string dllPath)
   {
     Licensed = new Validator().ISACTIVATED(Path.Combine(Path.GetDirectoryName(dllPath), "MFLicense.dat"));
-    initialized = true;
     return Licensed;
   }
 }
