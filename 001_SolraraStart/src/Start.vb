@@ -128,7 +128,7 @@ Module Start
 
                         If downloadSize <> downloadDestSize Then 'file is different size so new version
                             Dim downloadFileVersion As String = filer.UnzipFileVersion(downloadLocation, "vsolrara.exe")
-                            Dim ListOK As Boolean = False
+                            Dim ListOK As Boolean = downloadFileVersion > dataFileVersion AndAlso My.Settings.autoInstall
                             If downloadFileVersion > dataFileVersion AndAlso My.Settings.autoInstall = False AndAlso MsgBox(GetLanguageString() + " " + downloadFileVersion, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
                                 ListOK = True
                                 If MsgBox(GetLanguageString2(), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
