@@ -17,6 +17,7 @@ Public Class StartTests
     ReadOnly temp As String = Path.Combine(root, "temp")
     ReadOnly download As String = Path.Combine(root, "temp", "vsolrarazip4.zip")
     ReadOnly built As String = AppDomain.CurrentDomain.BaseDirectory
+    ReadOnly filer As New ClsFileHelper
 
     Public Sub New()
         Dim name = "SolraraTest" + Path.GetFileName(root).Replace(".", "")
@@ -25,13 +26,13 @@ Public Class StartTests
         Directory.CreateDirectory(programFolder)
         Directory.CreateDirectory(home)
         Directory.CreateDirectory(temp)
-        For Each file In Directory.GetFiles(built)
-            System.IO.File.Copy(file, Path.Combine(programFolder, Path.GetFileName(file)))
+        For Each builtFile In Directory.GetFiles(built)
+            File.Copy(builtFile, Path.Combine(programFolder, Path.GetFileName(builtFile)))
         Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If File.Exists(maintenanceValid) Then File.Delete(maintenanceValid)
+        File.Delete(maintenanceValid)
         If Directory.Exists(dataFolder) Then Directory.Delete(dataFolder, True)
         Directory.Delete(root, True)
         For Each folder In {Path.Combine(common, Company, "SolraraProgram"), Path.Combine(common, Company, "Solrara"), Path.Combine(common, Company)}
@@ -55,10 +56,6 @@ Public Class StartTests
         End Using
     End Sub
 
-    Private Function Version(ByVal file As String) As String
-        Return FileVersionInfo.GetVersionInfo(file).FileVersion
-    End Function
-
     <Fact>
     Public Sub CommandLineHandsEveryArgumentOn()
         RunLauncher("""first one""", "second", """third one""")
@@ -70,14 +67,14 @@ Public Class StartTests
         File.WriteAllText(maintenanceValid, "")
         RunLauncher()
         'the first run copies the program folder's files to the data folder
-        Assert.Equal("1.0.0.0", Version(Path.Combine(dataFolder, "vsolrara.exe")))
+        Assert.Equal("1.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
 
         Dim userConfig = Directory.GetFiles(home, "user.config", SearchOption.AllDirectories)(0)
         File.WriteAllText(userConfig, File.ReadAllText(userConfig).Replace("<setting name=""MustUpgrade""", "<setting name=""autoInstall"" serializeAs=""String""><value>True</value></setting><setting name=""MustUpgrade"""))
         MakeDownload()
         RunLauncher("one")
 
-        Assert.Equal("2.0.0.0", Version(Path.Combine(dataFolder, "vsolrara.exe")))
+        Assert.Equal("2.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
         Assert.Equal(File.ReadAllBytes(download), File.ReadAllBytes(Path.Combine(dataFolder, "vsolrarazip4.zip")))
         Assert.Equal({"one"}, File.ReadAllLines(Path.Combine(dataFolder, "vsolrara.args")))
     End Sub
@@ -99,7 +96,7 @@ Public Class StartTests
         File.Copy(Path.Combine(built, "newer", "vsolrara.exe"), Path.Combine(programFolder, "vsolrara.exe"), True)
         MakeDownload()
         RunLauncher()
-        Assert.Equal("2.0.0.0", Version(Path.Combine(dataFolder, "vsolrara.exe")))
+        Assert.Equal("2.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
         Assert.False(File.Exists(download))
         Assert.True(File.Exists(Path.Combine(programFolder, "vsolrara.args")))
     End Sub

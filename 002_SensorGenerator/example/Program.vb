@@ -12,6 +12,7 @@ Module Program
             Console.WriteLine("SchemaValues.{0} = {1}", field.Name, field.GetValue(gMySensors.SchemaValues))
         Next
 
+        'boxed once, so that SetValue changes this map and not a copy of it
         Dim map As ValueType = New SensorSchemaMapType
         For Each flag In args
             GetType(SensorSchemaMapType).GetField(flag).SetValue(map, True)
