@@ -25,6 +25,13 @@ Public Class ClsFileHelper
         Return FileVersionInfo.GetVersionInfo(fileName).FileVersion
     End Function
 
+    'a file version to compare part by part; "0", or one that does not parse, is 0.0
+    Public Function ToVersion(ByVal fileVersion As String) As Version
+        Dim parsed As Version = Nothing
+        If Version.TryParse(fileVersion, parsed) Then Return parsed
+        Return New Version(0, 0)
+    End Function
+
     '0 when there is no file
     Public Function GetFileSize(ByVal fileName As String) As Long
         If Not File.Exists(fileName) Then Return 0

@@ -111,7 +111,7 @@ Module Start
 
             If RunOnlyVersion = False Then
 
-                If exeVersion > dataVersion Then
+                If filer.ToVersion(exeVersion) > filer.ToVersion(dataVersion) Then
                     'program upgraded so copy to Data
                     filer.CopyProgramFileToData(programFolder, exeFolder)
                     'Make sure download file is also deleted so it does not overwrite our newly copied data files
@@ -128,8 +128,8 @@ Module Start
 
                         If downloadSize <> downloadDestSize Then 'file is different size so new version
                             Dim downloadFileVersion As String = filer.UnzipFileVersion(downloadLocation, "vsolrara.exe")
-                            Dim ListOK As Boolean = downloadFileVersion > dataFileVersion AndAlso My.Settings.autoInstall
-                            If downloadFileVersion > dataFileVersion AndAlso My.Settings.autoInstall = False AndAlso MsgBox(GetLanguageString() + " " + downloadFileVersion, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
+                            Dim ListOK As Boolean = filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall
+                            If filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall = False AndAlso MsgBox(GetLanguageString() + " " + downloadFileVersion, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
                                 ListOK = True
                                 If MsgBox(GetLanguageString2(), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
                                     My.Settings.autoInstall = True
@@ -145,7 +145,7 @@ Module Start
                 End Try
             End If
 
-            If System.IO.File.Exists(exeLocation) AndAlso System.Diagnostics.Debugger.IsAttached = False AndAlso exeVersion <= dataVersion Then
+            If System.IO.File.Exists(exeLocation) AndAlso System.Diagnostics.Debugger.IsAttached = False AndAlso filer.ToVersion(exeVersion) <= filer.ToVersion(dataVersion) Then
                 Process.Start(New ProcessStartInfo(exeLocation) With {.Arguments = paraString})
 
             Else

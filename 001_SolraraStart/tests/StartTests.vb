@@ -67,14 +67,14 @@ Public Class StartTests
         File.WriteAllText(maintenanceValid, "")
         RunLauncher()
         'the first run copies the program folder's files to the data folder
-        Assert.Equal("1.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
+        Assert.Equal("9.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
 
         Dim userConfig = Directory.GetFiles(home, "user.config", SearchOption.AllDirectories)(0)
         File.WriteAllText(userConfig, File.ReadAllText(userConfig).Replace("<setting name=""MustUpgrade""", "<setting name=""autoInstall"" serializeAs=""String""><value>True</value></setting><setting name=""MustUpgrade"""))
         MakeDownload()
         RunLauncher("one")
 
-        Assert.Equal("2.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
+        Assert.Equal("10.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
         Assert.Equal(File.ReadAllBytes(download), File.ReadAllBytes(Path.Combine(dataFolder, "vsolrarazip4.zip")))
         Assert.Equal({"one"}, File.ReadAllLines(Path.Combine(dataFolder, "vsolrara.args")))
     End Sub
@@ -96,7 +96,7 @@ Public Class StartTests
         File.Copy(Path.Combine(built, "newer", "vsolrara.exe"), Path.Combine(programFolder, "vsolrara.exe"), True)
         MakeDownload()
         RunLauncher()
-        Assert.Equal("2.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
+        Assert.Equal("10.0.0.0", filer.GetFileVersion(Path.Combine(dataFolder, "vsolrara.exe")))
         Assert.False(File.Exists(download))
         Assert.True(File.Exists(Path.Combine(programFolder, "vsolrara.args")))
     End Sub
