@@ -59,6 +59,7 @@ Option Explicit On
         gMySensors.SchemaValues.EquipType = EquipType
         gMySensors.SchemaValues.Simulate = Simulate
         gMySensors.SchemaValues.Description = Description
+        gMySensors.SchemaValues.Comments = Comments
     End Sub
 
 End Structure

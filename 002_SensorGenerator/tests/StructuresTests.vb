@@ -4,7 +4,7 @@ Imports Xunit
 Public Class StructuresTests
 
     <Fact>
-    Public Sub PreserveCarriesEveryDefaultButComments()
+    Public Sub PreserveCarriesEveryDefault()
         gMySensors.SchemaValues = New SensorSchemaType(False)
         Dim schema As New SensorSchemaType(True)
         schema.Preserve()
@@ -22,7 +22,7 @@ Public Class StructuresTests
         Assert.Equal("TIMESTAMP", kept.TimeStamp)
         Assert.Equal("EQUIPMENTTYPE", kept.EquipType)
         Assert.Equal("DESCRIPTION", kept.Description)
-        Assert.Null(kept.Comments)
+        Assert.Equal("COMMENTS", kept.Comments)
     End Sub
 
     <Fact>
