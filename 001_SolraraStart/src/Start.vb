@@ -176,6 +176,7 @@ Module Start
             End If
             If Not Registree Is Nothing Then
                 regLanguage = Registree.GetValue("Lang")
+                Registree.Close()
             End If
         Catch
             'do nothing
@@ -214,6 +215,7 @@ Module Start
             End If
             If Not Registree Is Nothing Then
                 regLanguage = Registree.GetValue("Lang")
+                Registree.Close()
             End If
         Catch
             'do nothing
