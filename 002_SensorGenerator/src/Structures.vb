@@ -80,15 +80,15 @@ Public Structure BinaryStructure
     ''' Sets every field to initial except PTN and PVALUE, which keep the structure default of zero.
     ''' </summary>
     Sub New(ByVal initial As Integer)
-        PID = CInt(initial)
-        XP = CInt(initial)
-        YP = CInt(initial)
-        ZP = CInt(initial)
-        TRIANGLE = CInt(initial)
-        PID1 = CInt(initial)
-        PID2 = CInt(initial)
-        PID3 = CInt(initial)
-        COLORNUM = CInt(initial)
+        PID = initial
+        XP = initial
+        YP = initial
+        ZP = initial
+        TRIANGLE = initial
+        PID1 = initial
+        PID2 = initial
+        PID3 = initial
+        COLORNUM = initial
     End Sub
 
 End Structure
