@@ -16,17 +16,6 @@ namespace MathWorks.MATLAB.NET.Arrays
       this.values = values;
     }
 
-    public int[] Dimensions
-    {
-      get
-      {
-        int[] dimensions = new int[values.Rank];
-        for (int i = 0; i < values.Rank; i++)
-          dimensions[i] = values.GetLength(i);
-        return dimensions;
-      }
-    }
-
     public Array ToArray()
     {
       return (Array)values.Clone();

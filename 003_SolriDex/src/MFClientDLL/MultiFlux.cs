@@ -44,7 +44,7 @@ namespace MFClientDLL
 
   public static class MultiFlux
   {
-    private static long runTime = new long();
+    private static long runTime;
     private static MatlabRuntime mfNetHolder;
 
 
@@ -295,7 +295,7 @@ namespace MFClientDLL
         return new MFResult { successful = false };
       }
 
-      return new MFResult { successful = true, runtimeTicks = runTime, runtimeSeconds = (double)runTime / 1000.0 };
+      return new MFResult { successful = true, runtimeTicks = runTime, runtimeSeconds = runTime / 1000.0 };
     }
 
     ///
@@ -331,15 +331,9 @@ namespace MFClientDLL
         MWArray inargs0 = new MWNumericArray(2);
         MWArray inargs1 = new MWNumericArray(solverType);
         MWNumericArray inargs2 = (MWNumericArray)modelInput;
-        MWNumericArray inargs4 = (MWNumericArray)nbcInput; ;
+        MWNumericArray inargs4 = (MWNumericArray)nbcInput;
 
         MWArray[] outs = mfNetHolder.mfsolve(2, inargs0, inargs1, inargs2, inargs4);
-
-        int a = outs[0].Dimensions[0];
-        int b = outs[0].Dimensions[1];
-
-        int x = outs[1].Dimensions[0];
-        int y = outs[1].Dimensions[1];
 
         System.Array modelOut = outs[0].ToArray();
         System.Array nbcOut = outs[1].ToArray();
@@ -349,7 +343,7 @@ namespace MFClientDLL
 
         DebugLog.Log("Run Time: " + (runTime / 1000.0) + " seconds");
 
-        return new MFResult { successful = true, runtimeTicks = runTime, runtimeSeconds = (double)runTime / 1000.0, modelOutput = (double[,])modelOut, nbcOutput = (double[,])nbcOut };
+        return new MFResult { successful = true, runtimeTicks = runTime, runtimeSeconds = runTime / 1000.0, modelOutput = (double[,])modelOut, nbcOutput = (double[,])nbcOut };
       }
       catch (Exception ex)
       {
