@@ -97,7 +97,7 @@ Module Start
             programLocation = programFolder + "\" + fileExe
             programName = System.IO.Path.GetFileNameWithoutExtension(System.Diagnostics.Process.GetCurrentProcess.MainModule.FileName)
 
-            Dim CheckRunning As Integer = (filer.CountApplicationRunning(programName))
+            Dim CheckRunning As Integer = filer.CountApplicationRunning(programName)
 
             If maintenanceValidFlag = False Or CheckRunning > 1 Then RunOnlyVersion = True
 
