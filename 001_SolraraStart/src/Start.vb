@@ -50,7 +50,7 @@ Module Start
 
         Call threadShowForm.Start()
 
-        ShowStuff()
+        RunWithFirstArgument()
 
         My.Settings.Save()
         End
@@ -62,7 +62,7 @@ Module Start
         Thread.Sleep(10000)
     End Sub
 
-    Private Sub ShowStuff()
+    Private Sub RunWithFirstArgument()
 
         Dim ArgStore() As String = System.Environment.GetCommandLineArgs()
         Dim parameters As String
