@@ -129,9 +129,9 @@ Module Start
                         If downloadSize <> downloadDestSize Then 'file is different size so new version
                             Dim downloadFileVersion As String = filer.UnzipFileVersion(downloadLocation, "vsolrara.exe")
                             Dim ListOK As Boolean = filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall
-                            If filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall = False AndAlso MsgBox(GetLanguageString() + " " + downloadFileVersion, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
+                            If filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall = False AndAlso MsgBox(GetNewVersionText() + " " + downloadFileVersion, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
                                 ListOK = True
-                                If MsgBox(GetLanguageString2(), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
+                                If MsgBox(GetAutoInstallQuestion(), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
                                     My.Settings.autoInstall = True
                                 End If
                             End If
@@ -165,7 +165,7 @@ Module Start
         Return RunOnlyVersion
     End Function
 
-    Private Function GetLanguageString() As String
+    Private Function GetNewVersionText() As String
         'get language
         Dim regLanguage As Object = Nothing
         Dim language As String
@@ -204,7 +204,7 @@ Module Start
         Return language
     End Function
 
-    Private Function GetLanguageString2() As String
+    Private Function GetAutoInstallQuestion() As String
         'get language
         Dim regLanguage As Object = Nothing
         Dim language As String
