@@ -170,13 +170,13 @@ Module Start
         Dim regLanguage As Object = Nothing
         Dim language As String
         Try
-            Dim Registree As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Systemv\Settings")
-            If Registree Is Nothing Then
-                Registree = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Systemv\Settings")
+            Dim settingsKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Systemv\Settings")
+            If settingsKey Is Nothing Then
+                settingsKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Systemv\Settings")
             End If
-            If Not Registree Is Nothing Then
-                regLanguage = Registree.GetValue("Lang")
-                Registree.Close()
+            If Not settingsKey Is Nothing Then
+                regLanguage = settingsKey.GetValue("Lang")
+                settingsKey.Close()
             End If
         Catch
             'do nothing
@@ -209,13 +209,13 @@ Module Start
         Dim regLanguage As Object = Nothing
         Dim language As String
         Try
-            Dim Registree As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Systemv\Settings")
-            If Registree Is Nothing Then
-                Registree = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Systemv\Settings")
+            Dim settingsKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Systemv\Settings")
+            If settingsKey Is Nothing Then
+                settingsKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Systemv\Settings")
             End If
-            If Not Registree Is Nothing Then
-                regLanguage = Registree.GetValue("Lang")
-                Registree.Close()
+            If Not settingsKey Is Nothing Then
+                regLanguage = settingsKey.GetValue("Lang")
+                settingsKey.Close()
             End If
         Catch
             'do nothing
