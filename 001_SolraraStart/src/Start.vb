@@ -128,15 +128,15 @@ Module Start
 
                         If downloadSize <> downloadDestSize Then 'file is different size so new version
                             Dim downloadFileVersion As String = filer.UnzipFileVersion(downloadLocation, "vsolrara.exe")
-                            Dim ListOK As Boolean = filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall
+                            Dim InstallOK As Boolean = filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall
                             If filer.ToVersion(downloadFileVersion) > filer.ToVersion(dataFileVersion) AndAlso My.Settings.autoInstall = False AndAlso MsgBox(GetNewVersionText() + " " + downloadFileVersion, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
-                                ListOK = True
+                                InstallOK = True
                                 If MsgBox(GetAutoInstallQuestion(), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Solrara Auto Install") = vbYes Then
                                     My.Settings.autoInstall = True
                                 End If
                             End If
 
-                            If ListOK AndAlso filer.UnzipFile(downloadLocation, exeFolder) = True Then System.IO.File.Copy(downloadLocation, downloadDestination, True)
+                            If InstallOK AndAlso filer.UnzipFile(downloadLocation, exeFolder) = True Then System.IO.File.Copy(downloadLocation, downloadDestination, True)
 
                         End If
                     End If
